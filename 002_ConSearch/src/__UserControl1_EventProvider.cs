@@ -1,0 +1,34 @@
+using System;
+using System.Runtime.InteropServices.ComTypes;
+using System.Collections;
+using Con_Search;
+namespace Con_Search
+{
+	internal sealed partial class __UserControl1_EventProvider : __UserControl1_Event , IDisposable
+	{
+		private IConnectionPointContainer m_ConnectionPointContainer;
+		private ArrayList m_aEventSinkHelpers;
+		private IConnectionPoint m_ConnectionPoint;
+		private void Init()
+		{
+			IConnectionPoint tmp = null;
+			Guid g = new Guid(new byte[] { 0x5d, 0x30, 0x91, 0xa3, 0x8, 0xc5, 0x5b, 0x4c, 0x85, 0x6, 0x59, 0xda, 0xf7, 0x33, 0x43, 0x14 });
+			m_ConnectionPointContainer.FindConnectionPoint(ref g, out tmp);
+			m_ConnectionPoint = (IConnectionPoint)tmp;
+			m_aEventSinkHelpers = new System.Collections.ArrayList();
+		}
+		public __UserControl1_EventProvider(object pUnk)
+		{
+			// Throws InvalidCastException unless pUnk exposes IConnectionPointContainer; the
+			// connection point itself is looked up later, in Init.
+			m_ConnectionPointContainer = (IConnectionPointContainer)pUnk;
+		}
+
+		public void Dispose()
+		{
+			Finalize();
+			// Cleanup has already run, so the finalizer must not run it a second time.
+			GC.SuppressFinalize(this);
+		}
+	}
+}

@@ -269,6 +269,19 @@ namespace BriteNo
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(115)]
         public virtual extern int SetHttpCookie([In()] [MarshalAs(UnmanagedType.BStr)] string cookieValue);
+
+        public virtual extern event _IVintaSoftTwainEvents_PostScanEventHandler PostScan;
+    }
+
+    /// <summary>
+    /// The coclass interface: a caller creates the component through it, and reaches both its
+    /// calls and its PostScan event.
+    /// </summary>
+    [ComImport()]
+    [Guid("1169E0CC-9E76-11D7-B1D8-FB63945DE96D")]
+    [CoClass(typeof(VintaSoftTwainClass))]
+    public interface VintaSoftTwain : IVintaSoftTwain, _IVintaSoftTwainEvents_Event
+    {
     }
 
     /// <summary>
@@ -292,6 +305,16 @@ namespace BriteNo
     /// </summary>
     [ComVisible(false)]
     public delegate void _IVintaSoftTwainEvents_PostScanEventHandler([In()] int flag);
+
+    /// <summary>
+    /// Managed face of _IVintaSoftTwainEvents; _IVintaSoftTwainEvents_EventProvider serves it.
+    /// </summary>
+    [ComEventInterface(typeof(_IVintaSoftTwainEvents), typeof(_IVintaSoftTwainEvents_EventProvider))]
+    [ComVisible(false)]
+    public interface _IVintaSoftTwainEvents_Event
+    {
+        event _IVintaSoftTwainEvents_PostScanEventHandler PostScan;
+    }
 
     /// <summary>
     /// The numeric values of the enums below mirror the component's constants and must not be

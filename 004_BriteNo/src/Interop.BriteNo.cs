@@ -67,9 +67,33 @@ namespace BriteNo {
 		public _IVintaSoftTwainEvents_EventProvider(object obj0) {
 			m_ConnectionPointContainer = ((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)(obj0));
 		}
+		event _IVintaSoftTwainEvents_PostScanEventHandler _IVintaSoftTwainEvents_Event.PostScan {
+			add { add_PostScan(value); }
+			remove { remove_PostScan(value); }
+		}
 		public void Dispose() {
 			Finalize();
 			System.GC.SuppressFinalize(this);
+		}
+		// Called by Dispose: under the lock, detaches the sinks still advised and releases the
+		// connection point.
+		public void Finalize() {
+			System.Threading.Monitor.Enter(this);
+			try {
+				if ((m_ConnectionPoint != null)) {
+					int cnt = m_aEventSinkHelpers.Count;
+					for (int i = 0; (i < cnt); i = (i + 1)) {
+						_IVintaSoftTwainEvents_SinkHelper helper = ((_IVintaSoftTwainEvents_SinkHelper)(m_aEventSinkHelpers[i]));
+						m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+					}
+					System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+					m_ConnectionPoint = null;
+					m_aEventSinkHelpers = null;
+				}
+			}
+			finally {
+				System.Threading.Monitor.Exit(this);
+			}
 		}
 	}
 }

@@ -30,5 +30,28 @@ namespace Con_Search
 			// Cleanup has already run, so the finalizer must not run it a second time.
 			GC.SuppressFinalize(this);
 		}
+
+		// Called by Dispose: detaches what is advised and releases the connection point.
+		public void Finalize()
+		{
+			System.Threading.Monitor.Enter(this);
+			try
+			{
+				if (m_ConnectionPoint != null)
+				{
+					foreach (__UserControl1_SinkHelper sink in m_aEventSinkHelpers)
+					{
+						m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+					}
+					System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+					m_ConnectionPoint = null;
+					m_aEventSinkHelpers = null;
+				}
+			}
+			finally
+			{
+				System.Threading.Monitor.Exit(this);
+			}
+		}
 	}
 }

@@ -30,6 +30,7 @@ Public Class DataLayerTests
             Assert.Equal("Dsn=cabinet", DataAccessHelper.GetDataAccess().GetConSettings(Nothing))
             GVariables.DefaultOdbc = False
             Assert.Equal("Dsn=cabinet;uid=<user>;pwd=<password>", DataAccessHelper.GetDataAccess().GetConSettings(Nothing))
+            GVariables.DefaultOdbc = True
             WithSetting("Cabinet_ConnectionString", "", Sub() Assert.Throws(Of NullReferenceException)(Function() DataAccessHelper.GetDataAccess().GetConSettings(Nothing)))
         Finally
             GVariables.DefaultOdbc = False
@@ -37,11 +38,14 @@ Public Class DataLayerTests
     End Sub
 
     <Fact>
-    Public Sub SaveFileStoresNothingForATypeOtherThanOneOrTwo()
+    Public Sub SaveFileStoresAndReportsOnlyTypesOneAndTwo()
         NewFolder()
         GVariables.G_BKUPType = 3
-        Call New BackupLog(1, Now, "3", "1.0", "source", "destination", "file.zip", "Done").SaveFile()
+        Assert.False(New BackupLog(1, Now, "3", "1.0", "source", "destination", "file.zip", "Done").SaveFile())
         Assert.Equal(0, DataAccessHelper.GetDataAccess().getMaxId())
+        GVariables.G_BKUPType = 1
+        Assert.True(New BackupLog(1, Now, "1", "1.0", "source", "destination", "file.zip", "Done").SaveFile())
+        Assert.Equal(1, DataAccessHelper.GetDataAccess().getMaxId())
     End Sub
 
     <Fact>

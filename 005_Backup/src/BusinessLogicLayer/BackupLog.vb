@@ -157,15 +157,17 @@ Namespace BusinessLogicLayer
         ''' <summary>
         ''' Writes only when G_BKUPType is 1 or 2, and stores nothing for any other value. Both
         ''' branches use the overload that takes the ID first and type and version as strings.
+        ''' Returns whether the entry was written, so False for any other value.
         ''' </summary>
         Public Function SaveFile() As Boolean
             ' A new data access object is created on every save.
             Dim objData As DataAccessLayer.DataAccess = DataAccessLayer.DataAccessHelper.GetDataAccess()
             If GVariables.G_BKUPType = 1 Then
-                objData.AddNewBackupLog(_BackupID, _BackupDate, _BackupType, _Version, _SourcePath, _DestinationPath, _BackupFileName, _Status)
+                Return objData.AddNewBackupLog(_BackupID, _BackupDate, _BackupType, _Version, _SourcePath, _DestinationPath, _BackupFileName, _Status)
             ElseIf GVariables.G_BKUPType = 2 Then
-                objData.AddNewBackupLog(_BackupID, _BackupDate, _BackupType, _Version, _SourcePath, _DestinationPath, _BackupFileName, _Status)
+                Return objData.AddNewBackupLog(_BackupID, _BackupDate, _BackupType, _Version, _SourcePath, _DestinationPath, _BackupFileName, _Status)
             End If
+            Return False
         End Function
 #End Region
 

@@ -30,9 +30,8 @@ Namespace DataAccessLayer
         Protected ReadOnly Property ConnectionString() As String
             Get
                 Dim ConnString As String = ""
-                ' An empty Cabinet_ConnectionString throws below even when DefaultOdbc is False,
-                ' because the fixed DSN is reached only when the setting has a value.
-                If Not String.IsNullOrEmpty(My.Settings.Cabinet_ConnectionString) Then
+                ' The setting is needed only when DefaultOdbc is True; else the fixed DSN is used.
+                If GVariables.DefaultOdbc = False OrElse Not String.IsNullOrEmpty(My.Settings.Cabinet_ConnectionString) Then
                     If GVariables.DefaultOdbc = True Then
                         ConnString = My.Settings.Cabinet_ConnectionString.ToString
                     Else

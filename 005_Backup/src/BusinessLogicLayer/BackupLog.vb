@@ -135,7 +135,7 @@ Namespace BusinessLogicLayer
         ''' This property reads and writes _Status, which SaveFile passes as the status argument.
         ''' Unlike the path properties, it returns an empty string unchanged.
         ''' </summary>
-        Public Property NewProperty() As String
+        Public Property Status() As String
             Get
                 Return _Status
             End Get

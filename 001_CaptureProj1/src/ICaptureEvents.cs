@@ -5,7 +5,7 @@ namespace CaptureProj1
 {
     /// <summary>
     /// The capture component's outgoing (source) interface. Its Guid is the one that
-    /// ICaptureEvents_EventProvider.Init builds from 16 bytes to find the connection point.
+    /// ICaptureEvents_EventProvider.Init looks up to find the connection point.
     /// </summary>
     [ComImport]
     [Guid("19F9490D-87F4-4816-AB95-210D851D1604")]

@@ -40,14 +40,12 @@ namespace CaptureProj1
         private void Init()
         {
             IConnectionPoint tempIConnectionPoint=null;
-            // Identifies the outgoing event interface to look up on the component. The Guid
-            // constructor takes exactly 16 bytes.
-            Guid tempGuid = new Guid(new byte[] {
-            13,73,249,25,244,135,22,72,171,149,33,13,133,29,22,4});
+            // Identifies the outgoing event interface to look up on the component.
+            Guid tempGuid = typeof(ICaptureEvents).GUID;
             // Throws if the component offers no connection point for this interface. Nothing is
             // assigned in that case, so a later add tries the lookup again.
             m_ConnectionPointContainer.FindConnectionPoint(ref tempGuid, out tempIConnectionPoint);
-            m_ConnectionPoint = ((IConnectionPoint)(tempIConnectionPoint));
+            m_ConnectionPoint = tempIConnectionPoint;
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         /// <summary>

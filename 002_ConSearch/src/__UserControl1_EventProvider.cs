@@ -12,9 +12,9 @@ namespace Con_Search
 		private void Init()
 		{
 			IConnectionPoint tmp = null;
-			Guid g = new Guid(new byte[] { 0x5d, 0x30, 0x91, 0xa3, 0x8, 0xc5, 0x5b, 0x4c, 0x85, 0x6, 0x59, 0xda, 0xf7, 0x33, 0x43, 0x14 });
+			Guid g = typeof(__UserControl1).GUID;
 			m_ConnectionPointContainer.FindConnectionPoint(ref g, out tmp);
-			m_ConnectionPoint = (IConnectionPoint)tmp;
+			m_ConnectionPoint = tmp;
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
 		public __UserControl1_EventProvider(object pUnk)

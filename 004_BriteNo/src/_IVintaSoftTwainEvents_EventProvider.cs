@@ -9,10 +9,10 @@ namespace BriteNo {
 			System.Runtime.InteropServices.ComTypes.IConnectionPoint pCP = null;
 			// Event interface ID; FindConnectionPoint looks up the connection point registered for
 			// it.
-			System.Guid tmp = new System.Guid(new byte[] { (byte)0xCE, (byte)0xE0, (byte)0x69, (byte)0x11, (byte)0x76, (byte)0x9E, (byte)0xD7, (byte)0x11, (byte)0xB1, (byte)0xD8, (byte)0xFB, (byte)0x63, (byte)0x94, (byte)0x5D, (byte)0xE9, (byte)0x6D, });
+			System.Guid tmp = typeof(_IVintaSoftTwainEvents).GUID;
 
 			m_ConnectionPointContainer.FindConnectionPoint(ref tmp, out pCP);
-			m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)pCP;
+			m_ConnectionPoint = pCP;
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
 		public void add_PostScan (_IVintaSoftTwainEvents_PostScanEventHandler handler) {

@@ -64,8 +64,8 @@ namespace BriteNo {
 				System.Threading.Monitor.Exit(this);
 			}
 		}
-		public _IVintaSoftTwainEvents_EventProvider(object obj0) {
-			m_ConnectionPointContainer = ((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)(obj0));
+		public _IVintaSoftTwainEvents_EventProvider(object pUnk) {
+			m_ConnectionPointContainer = ((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)(pUnk));
 		}
 		event _IVintaSoftTwainEvents_PostScanEventHandler _IVintaSoftTwainEvents_Event.PostScan {
 			add { add_PostScan(value); }

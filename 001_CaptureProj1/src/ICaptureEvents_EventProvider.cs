@@ -29,9 +29,9 @@ namespace CaptureProj1
         /// The cast throws InvalidCastException unless the object is a connection point container.
         /// The connection point itself is looked up only when a handler is first added.
         /// </summary>
-        public ICaptureEvents_EventProvider(object objectValue)
+        public ICaptureEvents_EventProvider(object pUnk)
         {
-            this.m_ConnectionPointContainer = ((IConnectionPointContainer)(objectValue));
+            this.m_ConnectionPointContainer = ((IConnectionPointContainer)(pUnk));
         }
         /// <summary>
         /// Runs lazily on the first add, and again after the last handler is removed. It must run
